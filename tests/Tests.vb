@@ -12,8 +12,8 @@ Public Class Tests
             Sub()
                 Schritt += 1
                 If Schritt = 3 Then Tippe("x"c)
-                Dim Bild = WinMain.MYUSER.MYMK2DDRAW.Backsurface
                 If Schritt = 6 Then
+                    Dim Bild = WinMain.MYUSER.MYMK2DDRAW.Backsurface
                     Kachel = Bild.GetPixel(48, 48)
                     Leer = Bild.GetPixel(16, 48)
                     Tippe(ChrW(27))

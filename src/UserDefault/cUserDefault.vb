@@ -6,7 +6,7 @@ Namespace UserDefault
 
         Private MyForm As Form
         Private MyTaste As Integer
-        Private MyMap As String()
+        Private MyMap As String()()
 
         Public Sub ShowDirectX2DForm()
             MyForm = New Form With {.ClientSize = New Size(640, 480), .Text = "DirectX2DForm"}
@@ -30,14 +30,14 @@ Namespace UserDefault
         End Function
 
         Public Sub LoadMap(Datei As String)
-            MyMap = IO.File.ReadAllLines(Datei)
+            MyMap = IO.File.ReadAllLines(Datei).Select(Function(Zeile) Zeile.Split(" "c)).ToArray()
         End Sub
 
         Public Sub DrawMapPlayfield(Nr As Integer, Transparent As Boolean)
             Using g = Graphics.FromImage(MYMK2DDRAW.PlayField(Nr))
                 g.Clear(If(Transparent, Color.Transparent, Color.Black))
                 For Zeile = 0 To UBound(MyMap)
-                    Dim Felder = MyMap(Zeile).Split(" "c)
+                    Dim Felder = MyMap(Zeile)
                     For Spalte = 0 To UBound(Felder)
                         If Felder(Spalte) <> 0 Then g.DrawImage(MYMK2DDRAW.Bilder(Felder(Spalte)), Spalte * 32, Zeile * 32, 32, 32)
                     Next
