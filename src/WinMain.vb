@@ -97,6 +97,7 @@ Friend Module WinMain
         Call MYUSER.MYMK2DDRAW.LöscheBild(1)
         ' Teardown runs in reverse of setup: images, then the backsurface, then the form.
         Call MYUSER.MYMK2DDRAW.LöscheBild(2)
+        Call MYUSER.MYMK2DDRAW.LöscheBild(3)
 
         'Freigeben vom Backsurface
         Call MYUSER.MYMK2DDRAW.DeAktiviere(MYUSER.GetDirectX2DForm)

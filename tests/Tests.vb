@@ -22,7 +22,7 @@ Public Class Tests
         WinMain.MyOnEventUser()
         Assert.Equal(Color.Blue.ToArgb(), Kachel.ToArgb())
         Assert.Equal(Color.Black.ToArgb(), Leer.ToArgb())
-        Assert.Null(WinMain.MYUSER.MYMK2DDRAW.Bilder(1))
+        Assert.Empty(WinMain.MYUSER.MYMK2DDRAW.Bilder.OfType(Of Bitmap))
         Assert.True(WinMain.MYUSER.GetDirectX2DForm().IsDisposed)
     End Sub
 
