@@ -8,7 +8,7 @@ Friend Module WinMain
 
     '*** Public Member ***
 #Region "Public"
-    Public MyDeviceLoost As Boolean
+    Public MyDeviceLost As Boolean
 
 #End Region
 
