@@ -66,7 +66,7 @@ Friend Module WinMain
         Do
 
             'Abfrage auf Escapetaste
-            If MYUSER.GetKeyAsci() = 27 Then
+            If MYUSER.GetKeyAsci() = Keys.Escape Then
                 ' Setting the flag does not leave the loop at once; the rest of this frame is
                 ' still drawn before the Until check ends it.
                 bQuitLoop = True

@@ -16,7 +16,7 @@ Public Class Tests
                     Dim Bild = WinMain.MYUSER.MYMK2DDRAW.Backsurface
                     Kachel = Bild.GetPixel(48, 48)
                     Leer = Bild.GetPixel(16, 48)
-                    Tippe(ChrW(27))
+                    Tippe(ChrW(Keys.Escape))
                 End If
             End Sub
         WinMain.MyOnEventUser()
